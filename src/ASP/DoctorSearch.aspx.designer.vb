@@ -122,7 +122,7 @@ Namespace ASP
             cmbHospital = hospitalSelect
             hospitalSelect.TemplateControl = Me
             CType(hospitalSelect, IAttributeAccessor).SetAttribute("class", "input_single2  W93 colorMeBlue noValue")
-            CType(hospitalSelect, IAttributeAccessor).SetAttribute("style", "width: 16%; margin-left: 5%; margin-top: -3%;height: 77%; padding-top: 4px;" & vbCrLf & "    margin-top: -33px;position:relative;")
+            CType(hospitalSelect, IAttributeAccessor).SetAttribute("style", "width: 16%; margin-left: 5%;height: 77%; padding-top: 4px;" & vbCrLf & "    margin-top: -33px;position:relative;")
             hospitalSelect.Name = "cmbHospital"
             hospitalSelect.ID = "cmbHospital"
             CType(hospitalSelect, IAttributeAccessor).SetAttribute("placeholder", "Hospital")
