@@ -8,7 +8,8 @@ Public Class GenFunction
     ''' <summary>Has the browser run script after each load and partial postback: after the page's
     ''' controls, or before them when beforeControls is True.</summary>
     Public Sub RunScript(ByVal page As Page, ByVal script As String, ByVal beforeControls As Boolean)
-        If Not script.TrimEnd().EndsWith(";") Then script = script.TrimEnd() & ";"
+        script = script.TrimEnd()
+        If Not script.EndsWith(";") Then script &= ";"
         If beforeControls Then
             ScriptManager.RegisterClientScriptBlock(page, page.GetType(), script, script, True)
         Else
