@@ -15,11 +15,8 @@ Partial Class Billing_DoctorSearch
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         _genFun.CheckSession()
         _genFun.RunScript(Me, "setPageNation()", False)
-        Dim hoCode As String = Session("HoCode")
         If Not Me.IsPostBack Then
-            Dim dt As New DataTable
-            dt = _SettingsBLL.GetHospital("", "T")
-            cmbHospital.DataSource = dt
+            cmbHospital.DataSource = _SettingsBLL.GetHospital("", "T")
             cmbHospital.DataTextField = "MHC_DESC"
             cmbHospital.DataValueField = "MH_CODE"
             cmbHospital.DataBind()
@@ -36,7 +33,6 @@ Partial Class Billing_DoctorSearch
 
     Private Sub SearchPatient()
 
-        Dim sHospCode As String = cmbHospital.Value
         If cmbHospital.Value.Trim.Length > 0 And cmbHospital.SelectedIndex > 0 Then
             ' Single quotes are doubled so the code stays inside the SQL string literal.
             _sFilter &= " doctor_multi.mh_code = '" & cmbHospital.Value.Trim.Replace("'", "''") & "'"
