@@ -20,7 +20,7 @@ Partial Class Billing_DoctorSearch
             cmbHospital.DataTextField = "MHC_DESC"
             cmbHospital.DataValueField = "MH_CODE"
             cmbHospital.DataBind()
-            ' Inserted after DataBind so it stays first. SearchPatient treats index 0 as no
+            ' Inserted after DataBind so it stays first. SearchDoctors treats index 0 as no
             ' hospital filter.
             cmbHospital.Items.Insert(0, "ALL HOSPITALS")
             cmbHospital.Value = Session("HoCode")
@@ -31,7 +31,7 @@ Partial Class Billing_DoctorSearch
 
     End Sub
 
-    Private Sub SearchPatient()
+    Private Sub SearchDoctors()
 
         If cmbHospital.Value.Trim.Length > 0 And cmbHospital.SelectedIndex > 0 Then
             ' Single quotes are doubled so the code stays inside the SQL string literal.
@@ -46,6 +46,6 @@ Partial Class Billing_DoctorSearch
     End Sub
 
     Protected Sub btnPatientSearch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPatientSearch.Click
-        SearchPatient()
+        SearchDoctors()
     End Sub
 End Class
