@@ -141,11 +141,11 @@ Namespace ASP
             literal.TemplateControl = Me
             literal.SetStaticString(0, vbCrLf & "               <tr>" & vbCrLf & "                 <td class=""btnTd"" style=""width: 5%; margin-bottom: 2px"">" & vbCrLf & "                                  ")
             literal.SetStaticString(1, vbCrLf & "                   ")
-            AddHandler literal.DataBinding, AddressOf __DataBind__control12
+            AddHandler literal.DataBinding, AddressOf __DataBinding__control12
             Return literal
         End Function
 
-        Public Sub __DataBind__control12(sender As Object, e As EventArgs)
+        Public Sub __DataBinding__control12(sender As Object, e As EventArgs)
             Dim item As RepeaterItem
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             item = CType(literal.BindingContainer, RepeaterItem)
@@ -180,11 +180,11 @@ Namespace ASP
             literal.SetStaticString(4, vbCrLf & "                       </td>" & vbCrLf & "                       <td style=""width: 10%;"">" & vbCrLf & "                                ")
             literal.SetStaticString(5, vbCrLf & "                       </td>" & vbCrLf & "                   <td  style=""width: 10%;"">" & vbCrLf & "                        ")
             literal.SetStaticString(6, vbCrLf & "                   </td>" & vbCrLf & "               " & vbCrLf & "               </tr>" & vbCrLf & "        " & vbCrLf & "        " & vbCrLf & "        ")
-            AddHandler literal.DataBinding, AddressOf __DataBind__control14
+            AddHandler literal.DataBinding, AddressOf __DataBinding__control14
             Return literal
         End Function
 
-        Public Sub __DataBind__control14(sender As Object, e As EventArgs)
+        Public Sub __DataBinding__control14(sender As Object, e As EventArgs)
             Dim item As RepeaterItem
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
             item = CType(literal.BindingContainer, RepeaterItem)
